@@ -7,7 +7,7 @@ Friend Class SequenceReport
     Private Shared StartText As String
     Private Shared MaxIterations As Long
 
-    Private Shared Sub Main(args As String())
+    Public Shared Sub Main(args As String())
         Console.BackgroundColor = ConsoleColor.Black
         Console.SetWindowPosition(0, 0)
         ' The output column is one character narrower than the buffer, so a padded line never
