@@ -4,6 +4,7 @@ Imports System.Text
 Imports Xunit
 
 Public Class SequenceReportTests
+    Implements IDisposable
     Private ReadOnly Folder As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName
     Private ReadOnly English() As String = Resources.SecondLanguageMessages
 
@@ -24,6 +25,10 @@ Public Class SequenceReportTests
             Return output.Result.Replace(vbCr, "")
         End Using
     End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Directory.Delete(Folder, True)
+    End Sub
 
     Private Function Log(name As String) As String()
         Return If(File.Exists(Path.Combine(Folder, name)), File.ReadAllLines(Path.Combine(Folder, name)), New String() {})
