@@ -34,13 +34,13 @@ Friend Class UiText
     Public Const DurationSuffix As String = " (hh:mm:ss.fff)"
     Public Const PalindromeLabel As String = ": "
     Public Const PalindromeNote As String = "."
-    Public Const PalindromeLogLabel As String = ": "
+    Public Const PalindromeLogLabel As String = PalindromeLabel
     Public Const StepLabel As String = "#"
     Public Const ReversedLabel As String = "+ "
     Public Const SumLabel As String = "= "
-    Public Const StepPrefix As String = "#"
-    Public Const ReversedPrefix As String = "+ "
-    Public Const SumPrefix As String = "= "
+    Public Const StepPrefix As String = StepLabel
+    Public Const ReversedPrefix As String = ReversedLabel
+    Public Const SumPrefix As String = SumLabel
     Public Const StepSeparator1 As String = vbTab
     Public Const StepSeparator2 As String = vbTab
     Public Const StepSeparator3 As String = vbTab

@@ -44,9 +44,9 @@ Public Class SequenceReportTests
         Assert.Contains(English(5) & vbLf & "100" & vbLf, output)
         Assert.Contains(Formatted(4884), output)
         Assert.Contains(English(11) & "4" & English(12), output)
-        Assert.Equal(4, Log(UiText.StepLogFile1).Length)
-        Assert.Equal(4, Log(UiText.StepLogFile2).Length)
-        Assert.Equal(4, Log(UiText.StepLogFile3).Length)
+        For Each stepLog In {UiText.StepLogFile1, UiText.StepLogFile2, UiText.StepLogFile3}
+            Assert.Equal(4, Log(stepLog).Length)
+        Next
         Assert.Contains(Formatted(1353) & UiText.StepSeparator2 & Formatted(3531), Log(UiText.StepLogFile2)(3))
         Assert.Contains(Formatted(4884), Assert.Single(Log(UiText.ResultLogFile)))
     End Sub
