@@ -26,8 +26,10 @@ Friend Class SequenceReport
             Console.WriteLine(UiText.LanguagePrompt)
             Console.ForegroundColor = ConsoleColor.Green
             ' The typed number selects the language. The prompt repeats until it maps to one of
-            ' the two known codes.
-            Idioma_ = Resources.LanguageByIndex(Convert.ToInt32(Console.ReadLine()))
+            ' the two known codes; text that is no number counts as 0.
+            Dim Indice_ As Integer
+            Integer.TryParse(Console.ReadLine(), Indice_)
+            Idioma_ = Resources.LanguageByIndex(Indice_)
             If Idioma_ = UiText.FirstLanguageCode Then
                 Messages = Resources.FirstLanguageMessages
                 Exit Do
@@ -109,7 +111,7 @@ Friend Class SequenceReport
                         MaxIterations = Convert.ToInt64(Console.ReadLine())
                     End If
 
-                Catch ex As FormatException
+                Catch ex As Exception When TypeOf ex Is FormatException OrElse TypeOf ex Is OverflowException
                     Console.ForegroundColor = ConsoleColor.Red
                     Console.WriteLine(Messages(20))
                     Continue Do
@@ -195,8 +197,8 @@ Friend Class SequenceReport
                 Console.ForegroundColor = ConsoleColor.Green
                 ' After the loop, either this test or the one below holds, never both. A
                 ' palindrome reached on the step that brings Iteracion_ up to MaxIterations is
-                ' reported by the limit branch.
-                If Actual_ = Reverso_ AndAlso Iteracion_ < MaxIterations Then
+                ' still reported as a palindrome.
+                If Actual_ = Reverso_ Then
                     Dim ExitoConjeturaEnLaIteraccion_ As String = Convert.ToString(Messages(7))
                     Dim PeldañoInicial_ As String = Convert.ToString(Actual_.ToString(Formato_))
                     Dim Resultado_ As String = Convert.ToString(String.Concat(New Object() {Messages(9), LongitudFinal_, Messages(10), Digitos_, Messages(29)}))
@@ -220,7 +222,7 @@ Friend Class SequenceReport
                         mytextlogfile.WriteLine(String.Concat(New Object() {UiText.ResultPrefix, Messages(7), UiText.ResultSeparator1, Actual_.ToString(Formato_), UiText.ResultSeparator2, Messages(9), LongitudFinal_, Messages(10), Digitos_, Messages(29), UiText.ResultSeparator3, Original_.ToString(Formato_), UiText.ResultSeparator4, Messages(11), Iteracion_ - 1, Messages(12)}))
                     End Using
                 End If
-                If Iteracion_ >= MaxIterations Then
+                If Actual_ <> Reverso_ Then
                     ' Iteracion_ is printed as it stands, which is one more than the additions
                     ' performed.
                     Dim LimiteAlcanzado_ As String = Convert.ToString(String.Concat(New Object() {Messages(13), Iteracion_, Messages(14), Digitos_, Messages(16)}))
@@ -368,11 +370,12 @@ Friend Class SequenceReport
                     Next
                     For j = 0 To nodeTexts.Length - 1
                         For i = 0 To tvTemp.GetNodeCount(False) - 1
-                            ' Each sorted text is matched against every saved node, so one text
-                            ' can add more than one node. The sorted text is trimmed but node text
-                            ' is not.
-                            If nodeTexts(j).Trim() = tvTemp.Nodes(i).Text Then
+                            ' A saved node is taken out once it is added, so equal texts add each
+                            ' node once.
+                            If nodeTexts(j) = tvTemp.Nodes(i).Text Then
                                 ctree.Nodes.Add(tvTemp.Nodes(i).Clone())
+                                tvTemp.Nodes(i).Remove()
+                                Exit For
                             End If
                         Next
                     Next

@@ -53,7 +53,7 @@ Public Class SequenceReportTests
 
     <Fact>
     Public Sub LanguageNumberPicksTheMessagesAndAnyOtherAsksAgain()
-        Dim spanish = Run("3|1|1|1|")
+        Dim spanish = Run("x||3|1|1|1|")
         Assert.Contains(UiText.InvalidLanguage, spanish)
         Assert.Contains(Resources.FirstLanguageMessages(1), spanish)
         Assert.DoesNotContain(English(1), spanish)
