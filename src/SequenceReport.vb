@@ -122,10 +122,10 @@ Friend Class SequenceReport
             Console.ForegroundColor = ConsoleColor.Red
             ' The timer starts after all input, so the duration includes console and log writing,
             ' not only the additions.
-            Dim FechaNicial_ As DateTime = DateTime.Now
+            Dim FechaInicial_ As DateTime = DateTime.Now
             ' Messages(21) becomes part of a custom date format string, so any format letters in
             ' it are read as specifiers unless quoted.
-            Console.WriteLine(Messages(6) & FechaNicial_.ToString(UiText.StartDateFormat & Messages(21) & UiText.StartTimeFormat) & UiText.StartSuffix)
+            Console.WriteLine(Messages(6) & FechaInicial_.ToString(UiText.StartDateFormat & Messages(21) & UiText.StartTimeFormat) & UiText.StartSuffix)
 
             ' This counts typed characters, so leading zeros are included. For "0012" it is 4,
             ' although the value is 12.
@@ -199,25 +199,25 @@ Friend Class SequenceReport
                 ' palindrome reached on the step that brings Iteracion_ up to MaxIterations is
                 ' still reported as a palindrome.
                 If Actual_ = Reverso_ Then
-                    Dim ExitoConjeturaEnLaIteraccion_ As String = Convert.ToString(Messages(7))
-                    Dim PeldañoInicial_ As String = Convert.ToString(Actual_.ToString(Formato_))
+                    Dim PalindromoAlcanzado_ As String = Convert.ToString(Messages(7))
+                    Dim Palindromo_ As String = Convert.ToString(Actual_.ToString(Formato_))
                     Dim Resultado_ As String = Convert.ToString(String.Concat(New Object() {Messages(9), LongitudFinal_, Messages(10), Digitos_, Messages(29)}))
-                    Dim PilaProyectivaLogica_ As String = Convert.ToString(Original_.ToString(Formato_))
+                    Dim NumeroOriginal_ As String = Convert.ToString(Original_.ToString(Formato_))
                     ' Iteracion_ - 1 is the number of additions done, which is 4 for 87.
-                    Dim TiempoInicial_ As String = Convert.ToString(String.Concat(Messages(11), Iteracion_ - 1, Messages(12)))
+                    Dim Sumas_ As String = Convert.ToString(String.Concat(Messages(11), Iteracion_ - 1, Messages(12)))
 
                     'Impresion de columnas con el modulo de Console
                     Console.ForegroundColor = ConsoleColor.Red
                     Console.WriteLine()
-                    Console.WriteLine(ExitoConjeturaEnLaIteraccion_.PadLeft(Ancho_))
+                    Console.WriteLine(PalindromoAlcanzado_.PadLeft(Ancho_))
                     Console.ForegroundColor = ConsoleColor.Green
-                    Console.WriteLine(PeldañoInicial_.PadLeft(Ancho_))
+                    Console.WriteLine(Palindromo_.PadLeft(Ancho_))
                     Console.ForegroundColor = ConsoleColor.Red
                     Console.WriteLine(Resultado_.PadLeft(Ancho_))
                     Console.ForegroundColor = ConsoleColor.Green
-                    Console.WriteLine(PilaProyectivaLogica_.PadLeft(Ancho_))
+                    Console.WriteLine(NumeroOriginal_.PadLeft(Ancho_))
                     Console.ForegroundColor = ConsoleColor.Red
-                    Console.WriteLine(TiempoInicial_.PadLeft(Ancho_))
+                    Console.WriteLine(Sumas_.PadLeft(Ancho_))
                     Using mytextlogfile As StreamWriter = New StreamWriter(UiText.ResultLogFile, True)
                         mytextlogfile.WriteLine(String.Concat(New Object() {UiText.ResultPrefix, Messages(7), UiText.ResultSeparator1, Actual_.ToString(Formato_), UiText.ResultSeparator2, Messages(9), LongitudFinal_, Messages(10), Digitos_, Messages(29), UiText.ResultSeparator3, Original_.ToString(Formato_), UiText.ResultSeparator4, Messages(11), Iteracion_ - 1, Messages(12)}))
                     End Using
@@ -247,7 +247,7 @@ Friend Class SequenceReport
                 End If
             End If
             FechaFinal_ = DateTime.Now
-            Duracion_ = FechaFinal_ - FechaNicial_
+            Duracion_ = FechaFinal_ - FechaInicial_
             Console.ForegroundColor = ConsoleColor.Red
             Console.WriteLine(Messages(18) & FechaFinal_.ToString(UiText.EndDateFormat & Messages(21) & UiText.EndTimeFormat))
             Console.WriteLine(Messages(30) & Duracion_.ToString(UiText.DurationFormat) & UiText.DurationSuffix)
