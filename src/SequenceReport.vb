@@ -172,10 +172,10 @@ Friend Class SequenceReport
                     Using resultadoLog As StreamWriter = New StreamWriter(UiText.StepLogFile3, True)
                         resultadoLog.WriteLine(String.Concat(Iteracion_, UiText.StepSeparator4, (Actual_ + Reverso_).ToString(Formato_)))
                     End Using
-                    Paso_ = Convert.ToString(String.Concat(UiText.StepPrefix, Iteracion_))
-                    Valor_ = Convert.ToString(Actual_.ToString(Formato_))
-                    ReversoTexto_ = Convert.ToString(UiText.ReversedPrefix & Reverso_.ToString(Formato_))
-                    Dim Suma_ As String = Convert.ToString(UiText.SumPrefix & (Actual_ + Reverso_).ToString(Formato_))
+                    Paso_ = String.Concat(UiText.StepPrefix, Iteracion_)
+                    Valor_ = Actual_.ToString(Formato_)
+                    ReversoTexto_ = UiText.ReversedPrefix & Reverso_.ToString(Formato_)
+                    Dim Suma_ As String = UiText.SumPrefix & (Actual_ + Reverso_).ToString(Formato_)
                     Console.WriteLine()
                     Console.WriteLine(Paso_.PadLeft(Ancho_))
                     Console.WriteLine(Valor_.PadLeft(Ancho_))
@@ -192,19 +192,18 @@ Friend Class SequenceReport
                     Iteracion_ += 1
                 Loop
 
-                Dim TextoFinal_ As String = New String(Actual_.ToString().ToArray())
-                LongitudFinal_ = TextoFinal_.Length
+                LongitudFinal_ = Actual_.ToString().Length
                 Console.ForegroundColor = ConsoleColor.Green
                 ' After the loop, either this test or the one below holds, never both. A
                 ' palindrome reached on the step that brings Iteracion_ up to MaxIterations is
                 ' still reported as a palindrome.
                 If Actual_ = Reverso_ Then
-                    Dim PalindromoAlcanzado_ As String = Convert.ToString(Messages(7))
-                    Dim Palindromo_ As String = Convert.ToString(Actual_.ToString(Formato_))
-                    Dim Resultado_ As String = Convert.ToString(String.Concat(New Object() {Messages(9), LongitudFinal_, Messages(10), Digitos_, Messages(29)}))
-                    Dim NumeroOriginal_ As String = Convert.ToString(Original_.ToString(Formato_))
+                    Dim PalindromoAlcanzado_ As String = Messages(7)
+                    Dim Palindromo_ As String = Actual_.ToString(Formato_)
+                    Dim Resultado_ As String = String.Concat(New Object() {Messages(9), LongitudFinal_, Messages(10), Digitos_, Messages(29)})
+                    Dim NumeroOriginal_ As String = Original_.ToString(Formato_)
                     ' Iteracion_ - 1 is the number of additions done, which is 4 for 87.
-                    Dim Sumas_ As String = Convert.ToString(String.Concat(Messages(11), Iteracion_ - 1, Messages(12)))
+                    Dim Sumas_ As String = String.Concat(Messages(11), Iteracion_ - 1, Messages(12))
 
                     'Impresion de columnas con el modulo de Console
                     Console.ForegroundColor = ConsoleColor.Red
@@ -225,11 +224,11 @@ Friend Class SequenceReport
                 If Actual_ <> Reverso_ Then
                     ' Iteracion_ is printed as it stands, which is one more than the additions
                     ' performed.
-                    Dim LimiteAlcanzado_ As String = Convert.ToString(String.Concat(New Object() {Messages(13), Iteracion_, Messages(14), Digitos_, Messages(16)}))
-                    Dim NumeroOriginal_ As String = Convert.ToString(Original_.ToString(Formato_))
-                    Dim LongitudTexto_ As String = Convert.ToString(String.Concat(Messages(15), LongitudFinal_, Messages(16)))
-                    Dim UltimoValor_ As String = Convert.ToString(Actual_.ToString(Formato_))
-                    Dim SinPalindromo_ As String = Convert.ToString(Messages(17))
+                    Dim LimiteAlcanzado_ As String = String.Concat(New Object() {Messages(13), Iteracion_, Messages(14), Digitos_, Messages(16)})
+                    Dim NumeroOriginal_ As String = Original_.ToString(Formato_)
+                    Dim LongitudTexto_ As String = String.Concat(Messages(15), LongitudFinal_, Messages(16))
+                    Dim UltimoValor_ As String = Actual_.ToString(Formato_)
+                    Dim SinPalindromo_ As String = Messages(17)
                     Console.ForegroundColor = ConsoleColor.Red
                     Console.WriteLine()
                     Console.WriteLine(LimiteAlcanzado_.PadLeft(Ancho_))
