@@ -194,8 +194,7 @@ Friend Class SequenceReport
 
                 LongitudFinal_ = Actual_.ToString().Length
                 Console.ForegroundColor = ConsoleColor.Green
-                ' After the loop, either this test or the one below holds, never both. A
-                ' palindrome reached on the step that brings Iteracion_ up to MaxIterations is
+                ' A palindrome reached on the step that brings Iteracion_ up to MaxIterations is
                 ' still reported as a palindrome.
                 If Actual_ = Reverso_ Then
                     Dim PalindromoAlcanzado_ As String = Messages(7)
@@ -220,8 +219,7 @@ Friend Class SequenceReport
                     Using mytextlogfile As StreamWriter = New StreamWriter(UiText.ResultLogFile, True)
                         mytextlogfile.WriteLine(String.Concat(New Object() {UiText.ResultPrefix, Messages(7), UiText.ResultSeparator1, Actual_.ToString(Formato_), UiText.ResultSeparator2, Messages(9), LongitudFinal_, Messages(10), Digitos_, Messages(29), UiText.ResultSeparator3, Original_.ToString(Formato_), UiText.ResultSeparator4, Messages(11), Iteracion_ - 1, Messages(12)}))
                     End Using
-                End If
-                If Actual_ <> Reverso_ Then
+                Else
                     ' Iteracion_ is printed as it stands, which is one more than the additions
                     ' performed.
                     Dim LimiteAlcanzado_ As String = String.Concat(New Object() {Messages(13), Iteracion_, Messages(14), Digitos_, Messages(16)})
